@@ -90,7 +90,7 @@ Namespace Inventor
             Throw New ArgumentException("No property with id " & PropId)
         End Function
         ''' <summary>
-        ''' A PropId left out or passed as Missing.Value takes the next free id.
+        ''' A PropId left out or passed as Missing.Value takes the first free id from 2 on.
         ''' </summary>
         Public Function Add(ByVal PropValue As Object, ByVal Name As String, Optional ByVal PropId As Object = Nothing) As [Property]
             Dim id As Integer = 2
