@@ -277,9 +277,9 @@ Friend Class clsiProperties
     ''' Clears built-in property values when writing is enabled. "Part Number" is always kept, along
     ''' with any names in Skip; names are compared with Property.Name and case matters. Summary and
     ''' Document Summary values are all set to "". Design Tracking values are set to "" when they
-    ''' hold a String and to 0 when they hold a Decimal; values of every other type are kept. The
-    ''' first exception ends the whole clean-up silently, and the properties after it keep their
-    ''' values.
+    ''' hold a String and to 0 when they hold a Decimal; values of every other type are kept. An
+    ''' entry that refuses the new value, such as the thumbnail, keeps its value and the clean-up
+    ''' goes on; any other exception ends the whole clean-up silently.
     ''' </summary>
     Public Sub CleanAllInventorProperties(Optional Skip() As String = Nothing)
         Dim skipProps As New List(Of String) From {"Part Number"}
@@ -291,14 +291,22 @@ Friend Class clsiProperties
                     If skipProps.ToArray.Contains(Me.PropSet_SummaryInfo.Item(i).Name) Then
                         Continue For
                     Else
-                        Me.PropSet_SummaryInfo.Item(i).Value = ""
+                        Try
+                            Me.PropSet_SummaryInfo.Item(i).Value = ""
+                        Catch ex As Exception
+                            'Read-only entry: keep its value
+                        End Try
                     End If
                 Next
                 For i As Integer = Me.PropSet_DocSummaryInfo.Count To 1 Step -1
                     If skipProps.ToArray.Contains(Me.PropSet_DocSummaryInfo.Item(i).Name) Then
                         Continue For
                     Else
-                        Me.PropSet_DocSummaryInfo.Item(i).Value = ""
+                        Try
+                            Me.PropSet_DocSummaryInfo.Item(i).Value = ""
+                        Catch ex As Exception
+                            'Read-only entry: keep its value
+                        End Try
                     End If
                 Next
                 For i As Integer = Me.PropSet_DesignTracking.Count To 1 Step -1
@@ -308,10 +316,18 @@ Friend Class clsiProperties
                     Else
                         Select Case True
                             Case TypeOf oProperty.Value Is String
-                                oProperty.Value = ""
+                                Try
+                                    oProperty.Value = ""
+                                Catch ex As Exception
+                                    'Read-only entry: keep its value
+                                End Try
                                 Exit Select
                             Case TypeOf oProperty.Value Is Decimal
-                                oProperty.Value = 0
+                                Try
+                                    oProperty.Value = 0
+                                Catch ex As Exception
+                                    'Read-only entry: keep its value
+                                End Try
                                 Exit Select
                             Case TypeOf oProperty.Value Is Double
                                 Exit Select
@@ -541,13 +557,13 @@ Friend Class clsiProperties
     ''' nothing matches and CreateIfNotExist is True, a new property is added. Returns False when
     ''' writing is disabled, when an empty value is refused, when nothing matched and creation is
     ''' off, or when any step throws. For example, with AcceptEmptyValue False, a Value whose
-    ''' ToString is "" is refused and nothing is written.
+    ''' ToString is "", or a Value of Nothing, is refused and nothing is written.
     ''' </summary>
     Public Function SetUserProperty(ByVal DisplayName As String, Optional ByVal Value As Object = Nothing, Optional ByVal CreateIfNotExist As Boolean = True, Optional AcceptEmptyValue As Boolean = True) As Boolean
         Dim Result As Boolean = False
         Try
             If Me.m_WriteAble Then
-                If Value.ToString = "" And AcceptEmptyValue = False Then
+                If Value?.ToString = "" And AcceptEmptyValue = False Then
                     Result = False
                 Else
                     Dim existentProperty As Inventor.Property = Nothing
@@ -605,9 +621,10 @@ Friend Class clsiProperties
         End Try
     End Function
     ''' <summary>
-    ''' Deletes all user-defined properties except those named in Skip. Counts from Count down to 1
-    ''' because deleting an item shifts the indices of the items after it. The first failure ends
-    ''' the loop silently, and the properties not yet reached stay in place.
+    ''' Deletes all user-defined properties except those whose display name, ignoring case, is in
+    ''' Skip. Counts from Count down to 1 because deleting an item shifts the indices of the items
+    ''' after it. The first failure ends the loop silently, and the properties not yet reached stay
+    ''' in place.
     ''' </summary>
     Public Sub DeleteAllUserProperties(Optional Skip() As String = Nothing)
         Try
@@ -619,10 +636,8 @@ Friend Class clsiProperties
                 Else
                     For i As Integer = Me.PropSet_UserDefined.Count To 1 Step -1
                         Dim oProperty As Inventor.Property = Me.PropSet_UserDefined.Item(i)
-                        ' Each display name is lowered before the lookup but the Skip entries are
-                        ' not. So Skip entries must be given in lower case, or they protect
-                        ' nothing.
-                        If Skip.Contains(oProperty.DisplayName.ToLower) Then
+                        ' Display names and Skip entries are compared ignoring case.
+                        If Skip.Contains(oProperty.DisplayName, StringComparer.OrdinalIgnoreCase) Then
                             Continue For
                         Else
                             oProperty.Delete()

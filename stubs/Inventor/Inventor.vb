@@ -117,17 +117,31 @@ Namespace Inventor
         Private ReadOnly m_Parent As PropertySet
         Private m_DisplayName As String
 
+        Private m_Value As Object
+
         Public ReadOnly Name As String
         Public ReadOnly PropId As Integer
-        Public Value As Object
         Public Expression As String
+        ''' <summary>
+        ''' Set by a caller to play an entry the host refuses to write, such as the thumbnail.
+        ''' </summary>
+        Public IsReadOnly As Boolean
 
         Friend Sub New(ByVal Parent As PropertySet, ByVal Name As String, ByVal PropId As Integer, ByVal Value As Object)
             Me.m_Parent = Parent
             Me.Name = Name
             Me.PropId = PropId
-            Me.Value = Value
+            Me.m_Value = Value
         End Sub
+        Public Property Value() As Object
+            Get
+                Return Me.m_Value
+            End Get
+            Set(ByVal value As Object)
+                If Me.IsReadOnly Then Throw New InvalidOperationException(Me.Name & " is read-only")
+                Me.m_Value = value
+            End Set
+        End Property
         ''' <summary>
         ''' Equal to Name unless the caller sets another, as a localized host shows.
         ''' </summary>

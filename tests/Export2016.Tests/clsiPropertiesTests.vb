@@ -225,8 +225,8 @@ Public Class clsiPropertiesTests
         Assert.True(props.SetUserProperty("Color", ""))
         Assert.Equal(Of Object)("", UserSet(doc).Item("Color").Value)
         Assert.False(props.SetUserProperty("Finish", "matt", CreateIfNotExist:=False))
-        Assert.False(props.SetUserProperty("Finish"))
-        Assert.Equal(5, UserSet(doc).Count)
+        Assert.True(props.SetUserProperty("Finish"))
+        Assert.Null(UserSet(doc).Item("Finish").Value)
 
         Assert.False(New clsiProperties(doc).SetUserProperty("Color", "green"))
         Assert.Equal(Of Object)("", UserSet(doc).Item("Color").Value)
@@ -248,7 +248,7 @@ Public Class clsiPropertiesTests
     End Sub
 
     <Fact>
-    Public Sub DeleteAllUserPropertiesKeepsLowerCaseSkips()
+    Public Sub DeleteAllUserPropertiesKeepsSkips()
         Dim doc As Inventor.PartDocument = NewPart()
         UserSet(doc).Add("yes", "Keep")
         UserSet(doc).Add("no", "Mixed")
@@ -257,8 +257,9 @@ Public Class clsiPropertiesTests
 
         Dim props As New clsiProperties(doc, True)
         props.DeleteAllUserProperties({"keep", "Mixed"})
-        Assert.Equal(1, UserSet(doc).Count)
+        Assert.Equal(2, UserSet(doc).Count)
         Assert.Equal(Of Object)("yes", UserSet(doc).Item("Keep").Value)
+        Assert.Equal(Of Object)("no", UserSet(doc).Item("Mixed").Value)
         props.DeleteAllUserProperties()
         Assert.Equal(0, UserSet(doc).Count)
     End Sub
@@ -267,6 +268,8 @@ Public Class clsiPropertiesTests
     Public Sub CleanAllInventorPropertiesClearsByType()
         Dim doc As Inventor.PartDocument = NewPart()
         doc.PropertySets.Item(SUMMARY).Add(5, "Revision Number", 9)
+        doc.PropertySets.Item(SUMMARY).Add(New Object, "Thumbnail", 17).IsReadOnly = True
+        doc.PropertySets.Item(DESIGN_TRACKING).Add("{4D29B490-49B2-11D0-93C3-7E0706000000}", "Document SubType", 31).IsReadOnly = True
         Call New clsiProperties(doc).CleanAllInventorProperties()
         Assert.Equal(Of Object)("Bracket drawing", doc.PropertySets.Item(SUMMARY).ItemByPropId(2).Value)
 
