@@ -116,7 +116,6 @@ Namespace Inventor
     Public Class [Property]
         Private ReadOnly m_Parent As PropertySet
         Private m_DisplayName As String
-
         Private m_Value As Object
 
         Public ReadOnly Name As String

@@ -227,6 +227,7 @@ Public Class clsiPropertiesTests
         Assert.False(props.SetUserProperty("Finish", "matt", CreateIfNotExist:=False))
         Assert.True(props.SetUserProperty("Finish"))
         Assert.Null(UserSet(doc).Item("Finish").Value)
+        Assert.Equal(6, UserSet(doc).Count)
 
         Assert.False(New clsiProperties(doc).SetUserProperty("Color", "green"))
         Assert.Equal(Of Object)("", UserSet(doc).Item("Color").Value)
