@@ -288,7 +288,7 @@ Friend Class clsiProperties
         Try
             If Me.m_WriteAble Then
                 For i As Integer = Me.PropSet_SummaryInfo.Count To 1 Step -1
-                    If skipProps.ToArray.Contains(Me.PropSet_SummaryInfo.Item(i).Name) Then
+                    If skipProps.Contains(Me.PropSet_SummaryInfo.Item(i).Name) Then
                         Continue For
                     Else
                         Try
@@ -299,7 +299,7 @@ Friend Class clsiProperties
                     End If
                 Next
                 For i As Integer = Me.PropSet_DocSummaryInfo.Count To 1 Step -1
-                    If skipProps.ToArray.Contains(Me.PropSet_DocSummaryInfo.Item(i).Name) Then
+                    If skipProps.Contains(Me.PropSet_DocSummaryInfo.Item(i).Name) Then
                         Continue For
                     Else
                         Try
@@ -311,7 +311,7 @@ Friend Class clsiProperties
                 Next
                 For i As Integer = Me.PropSet_DesignTracking.Count To 1 Step -1
                     Dim oProperty As Inventor.Property = Me.PropSet_DesignTracking.Item(i)
-                    If skipProps.ToArray.Contains(Me.PropSet_DesignTracking.Item(i).Name) Then
+                    If skipProps.Contains(Me.PropSet_DesignTracking.Item(i).Name) Then
                         Continue For
                     Else
                         Select Case True
