@@ -321,24 +321,17 @@ Friend Class clsiProperties
                                 Catch ex As Exception
                                     'Read-only entry: keep its value
                                 End Try
-                                Exit Select
                             Case TypeOf oProperty.Value Is Decimal
                                 Try
                                     oProperty.Value = 0
                                 Catch ex As Exception
                                     'Read-only entry: keep its value
                                 End Try
-                                Exit Select
                             Case TypeOf oProperty.Value Is Double
-                                Exit Select
                             Case TypeOf oProperty.Value Is Integer
-                                Exit Select
                             Case TypeOf oProperty.Value Is DateTime
-                                Exit Select
                             Case TypeOf oProperty.Value Is Boolean
-                                Exit Select
                             Case Else
-                                Exit Select
                         End Select
                     End If
                 Next
