@@ -372,14 +372,12 @@ Friend Class clsiProperties
     ''' below, a missing property and one whose value is Nothing look the same.
     ''' </summary>
     Private Function GetInventorProperty(ByVal PropSet As Inventor.PropertySet, ByVal PropID As Integer) As Object
-        Dim Result As Object
         Try
-            Result = PropSet.ItemByPropId(PropID).Value
+            Return PropSet.ItemByPropId(PropID).Value
         Catch ex As Exception
             'Ignore
             Return Nothing
         End Try
-        Return Result
     End Function
     ''' <summary>
     ''' Matches the display name ignoring case; the first match wins.
