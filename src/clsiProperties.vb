@@ -117,7 +117,7 @@ Friend Class clsiProperties
             End If
             If TypeOf Occurrence.Definition Is Inventor.VirtualComponentDefinition Then
                 Dim VirtualCompDef As Inventor.VirtualComponentDefinition = Occurrence.Definition
-                Me.m_InvApplication = VirtualCompDef.Document.parent
+                Me.m_InvApplication = VirtualCompDef.Document.Parent
                 Me.m_Document = Nothing
                 Me.m_WriteAble = WriteAble
                 Me.PropSet_SummaryInfo = VirtualCompDef.PropertySets.Item(SUMMARY)
@@ -145,7 +145,7 @@ Friend Class clsiProperties
             If VirtualCompDef Is Nothing Then
                 Throw New ArgumentException("VirtualComponentDefinition is null")
             End If
-            Me.m_InvApplication = VirtualCompDef.Document.parent
+            Me.m_InvApplication = VirtualCompDef.Document.Parent
             Me.m_Document = Nothing
             Me.m_WriteAble = WriteAble
             Me.PropSet_SummaryInfo = VirtualCompDef.PropertySets.Item(SUMMARY)
